@@ -106,7 +106,7 @@ Public Class Form1
                 Port_selected = objIniFile.GetString("Settings", "Port_selected", "(none)")
             End If
             ' Errors from opening, such as a saved port that no longer exists or one in use, are
-            ' swallowed, so the form still loads.
+            ' reported by Open_com_port, so the form still loads.
             Try
                 Open_com_port()
             Catch ex As Exception
@@ -199,15 +199,15 @@ Public Class Form1
         Volume_Digit_1 = Asc(Mid((Volume), 1, 1))
         Try
             ' For a single-digit volume Mid returns an empty string and Asc throws, so
-            ' Volume_Digit_2 keeps the value left by the last two-digit volume.
+            ' Volume_Digit_2 becomes a leading "0".
             Volume_Digit_2 = Asc(Mid((Volume), 2, 1))
         Catch ex As Exception
-
+            Volume_Digit_2 = Asc("0")
         End Try
         Select Case TV_selected
             Case "Panasonic"
-                ' For 0 to 9 the kept byte is placed first, followed by the real digit: moving
-                ' from 10 to 9 sends 48 then 57.
+                ' For 0 to 9 the "0" is placed first, followed by the real digit: 9 sends 48
+                ' then 57.
                 If Volume > 9 Then
                     VOL_UP = {&H2, &H41, &H56, &H4C, &H3A, Volume_Digit_1, Volume_Digit_2, &H3} '<STX> AVL:Volume_digits <ETX>
                 Else
@@ -227,8 +227,7 @@ Public Class Form1
 
     Private Sub COM_Select_Box_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COM_Select_Box.SelectedIndexChanged
         SerialPort1.Close()
-        ' Only the first five entries reopen the port; for any later index the port stays closed
-        ' and the previous Port_selected is saved again.
+        ' Every entry from the fifth on reopens the port like the first four.
         Select Case COM_Select_Box.SelectedIndex
             Case 0
                 Port_selected = COM_Select_Box.SelectedItem
@@ -242,7 +241,7 @@ Public Class Form1
             Case 3
                 Port_selected = COM_Select_Box.SelectedItem
                 Open_com_port()
-            Case 4
+            Case Is >= 4
                 Port_selected = COM_Select_Box.SelectedItem
                 Open_com_port()
         End Select
@@ -250,14 +249,18 @@ Public Class Form1
     End Sub
 
     Sub Open_com_port()
-        ' 9600 baud, 8 data bits, no parity and one stop bit. Open throws if the port is missing
-        ' or busy, and this caller does not catch it.
+        ' 9600 baud, 8 data bits, no parity and one stop bit. A port that is missing or busy is
+        ' reported and left closed.
         SerialPort1.PortName = Port_selected
         SerialPort1.BaudRate = 9600
         SerialPort1.DataBits = 8
         SerialPort1.Parity = Parity.None
         SerialPort1.StopBits = StopBits.One
-        SerialPort1.Open()
+        Try
+            SerialPort1.Open()
+        Catch ex As Exception
+            MsgBox("Impossible d'ouvrir le port " & Port_selected & " : " & ex.Message)
+        End Try
     End Sub
 
     Private Sub TV_Box_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TV_Box.SelectedIndexChanged

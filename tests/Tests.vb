@@ -7,15 +7,19 @@ Imports Control_TV_RS232
 Module Tests
     Const TV_port As String = "/dev/ttyUSB0"
     ReadOnly Ini_path As String = Path.Combine(Application.StartupPath, "data.ini")
+    Dim Messages As Integer
 
     <STAThread>
     Sub Main()
         Dim Failed As Integer = 0
+        Dim Closer As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler Closer.Tick, AddressOf Close_message
         Dim All As New Dictionary(Of String, Action) From {
             {"IniFile: missing file or key gives the default, rewriting a key keeps the others", AddressOf Ini_rules},
             {"Load with no data.ini creates it and chooses Sharp", AddressOf Load_without_ini},
             {"Load with Panasonic and a missing port still opens", AddressOf Load_with_saved_choice},
             {"Choosing brand and port saves them, closing saves both", AddressOf Choices_saved},
+            {"Choosing a missing port is reported, the sixth port opens", AddressOf Port_choice},
             {"Allumer and Eteindre send power frames, Answer_Box shows the reply", AddressOf Power},
             {"MUTE toggles text, colour and frame", AddressOf Mute},
             {"Volume slider sends its value, progress bar follows", AddressOf Volume}}
@@ -34,6 +38,17 @@ Module Tests
 
     Sub Check(ByVal Condition As Boolean, ByVal What As String)
         If Not Condition Then Throw New Exception(What)
+    End Sub
+
+    ''' <summary>Closes each message box that the form shows, and counts it.</summary>
+    Sub Close_message(ByVal sender As Object, ByVal e As EventArgs)
+        For Each Open As Form In Application.OpenForms
+            If Not TypeOf Open Is Form1 Then
+                Messages += 1
+                Open.Close()
+                Exit For
+            End If
+        Next
     End Sub
 
     Function Find(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
@@ -88,8 +103,10 @@ Module Tests
 
     Sub Load_with_saved_choice()
         File.WriteAllLines(Ini_path, {"[Settings]", "Port_selected=/dev/ttyUSB9", "TV_selected=Panasonic"})
+        Dim Before As Integer = Messages
         Dim Form As Form1 = Open_form(Nothing)
         Check(Form.Visible, "form not shown")
+        Check(Messages = Before + 1, "missing port not reported")
         Check(Find(Of ComboBox)(Form, "TV_Box").Text = "Panasonic", "brand " & Find(Of ComboBox)(Form, "TV_Box").Text)
         Form.Close()
     End Sub
@@ -104,6 +121,21 @@ Module Tests
         Form.Close()
         Check(Ini.GetString("Settings", "TV_selected", "") = "Panasonic", "brand not saved at close")
         Check(Ini.GetString("Settings", "Port_selected", "") = TV_port, "port not saved at close")
+    End Sub
+
+    Sub Port_choice()
+        Dim Form As Form1 = Open_form("Sharp")
+        Dim Box As ComboBox = Find(Of ComboBox)(Form, "COM_Select_Box")
+        For n As Integer = 1 To 5
+            Box.Items.Insert(0, "/dev/ttyS" & (10 + n))
+        Next
+        Box.Items.Add("/dev/ttyUSB8")
+        Dim Before As Integer = Messages
+        Box.SelectedItem = "/dev/ttyUSB8"
+        Check(Messages = Before + 1, "missing port not reported")
+        Box.SelectedItem = TV_port
+        Check(Sent(AddressOf Find(Of Button)(Form, "Allumer_Button").PerformClick).Contains("POWR1 ->"), "sixth port not opened")
+        Form.Close()
     End Sub
 
     Sub Power()
@@ -141,6 +173,8 @@ Module Tests
                 Threading.Thread.Sleep(20)
             Next
             Check(Find(Of ProgressBar)(Form, "ProgressBar1").Value = 25, "progress bar")
+            Slider.Value = 5
+            Check(Sent(Sub() Scroll.Invoke(Slider, {EventArgs.Empty})).Contains(If(Brand = "Sharp", "VOLM05 ->", "AVL:05 ->")), Brand & " one-digit volume")
             Form.Close()
         Next
     End Sub
