@@ -49,9 +49,9 @@ Public Class Form1
 
 
     ''' <summary>
-    ''' Handles FormClosed despite its name; the port is closed before both choices are saved.
+    ''' The port is closed before both choices are saved.
     ''' </summary>
-    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub Form1_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         SerialPort1.Close()
         objIniFile.WriteString("Settings", "Port_selected", Port_selected)
         objIniFile.WriteString("Settings", "TV_selected", TV_selected)
