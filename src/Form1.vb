@@ -11,10 +11,10 @@ Public Class Form1
     Dim PON() As Byte = {&H2, &H50, &H4F, &H4E, &H3} '<STX> PON <ETX>
     Dim POF() As Byte = {&H2, &H50, &H4F, &H46, &H3} '<STX> POF <ETX>
     ''' <summary>
-    ''' VOL_UP and VOLM are rebuilt in TrackBar1_Scroll before every write, so the digit bytes taken
+    ''' AVL and VOLM are rebuilt in TrackBar1_Scroll before every write, so the digit bytes taken
     ''' here when the form is built are never sent.
     ''' </summary>
-    Dim VOL_UP() As Byte = {&H2, &H41, &H56, &H4C, &H3A, Volume_Digit_1, Volume_Digit_2, &H3} '<STX> AVL:Volume_digits <ETX>
+    Dim AVL() As Byte = {&H2, &H41, &H56, &H4C, &H3A, Volume_Digit_1, Volume_Digit_2, &H3} '<STX> AVL:Volume_digits <ETX>
     Dim Mute_1() As Byte = {&H2, &H41, &H4D, &H54, &H3A, &H31, &H3} '<STX> AMT:1 <ETX>
     Dim Mute_0() As Byte = {&H2, &H41, &H4D, &H54, &H3A, &H30, &H3} '<STX> AMT:0 <ETX>
     Dim POWR_ON() As Byte = {&H50, &H4F, &H57, &H52, &H31, &H20, &H20, &H20, &HD}
@@ -209,11 +209,11 @@ Public Class Form1
                 ' For 0 to 9 the "0" is placed first, followed by the real digit: 9 sends 48
                 ' then 57.
                 If Volume > 9 Then
-                    VOL_UP = {&H2, &H41, &H56, &H4C, &H3A, Volume_Digit_1, Volume_Digit_2, &H3} '<STX> AVL:Volume_digits <ETX>
+                    AVL = {&H2, &H41, &H56, &H4C, &H3A, Volume_Digit_1, Volume_Digit_2, &H3} '<STX> AVL:Volume_digits <ETX>
                 Else
-                    VOL_UP = {&H2, &H41, &H56, &H4C, &H3A, Volume_Digit_2, Volume_Digit_1, &H3} '<STX> AVL:Volume_digits <ETX>
+                    AVL = {&H2, &H41, &H56, &H4C, &H3A, Volume_Digit_2, Volume_Digit_1, &H3} '<STX> AVL:Volume_digits <ETX>
                 End If
-                SerialPort1.Write(VOL_UP, 0, VOL_UP.Length)
+                SerialPort1.Write(AVL, 0, AVL.Length)
             Case "Sharp"
                 If Volume > 9 Then
                     VOLM = {&H56, &H4F, &H4C, &H4D, Volume_Digit_1, Volume_Digit_2, &H20, &H20, &HD}
