@@ -186,7 +186,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub Timer1_Tick_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Both controls have Maximum 60, so the slider value always fits the bar.
         ProgressBar1.Value = TrackBar1.Value
     End Sub
