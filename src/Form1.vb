@@ -196,11 +196,11 @@ Public Class Form1
         Volume = TrackBar1.Value
         ' Volume is turned into text, and each character's code is taken: for 25, digit 1 is
         ' Asc("2") = 50 and digit 2 is Asc("5") = 53.
-        Volume_Digit_1 = Asc(Mid((Volume), 1, 1))
+        Volume_Digit_1 = Asc(Mid(Volume, 1, 1))
         Try
             ' For a single-digit volume Mid returns an empty string and Asc throws, so
             ' Volume_Digit_2 becomes a leading "0".
-            Volume_Digit_2 = Asc(Mid((Volume), 2, 1))
+            Volume_Digit_2 = Asc(Mid(Volume, 2, 1))
         Catch ex As Exception
             Volume_Digit_2 = Asc("0")
         End Try
