@@ -45,7 +45,7 @@ Public Class Form1
     Dim Pause_time_ms As Integer = 600
     Public IniPath As String = Application.StartupPath & "\data.ini"
     Public Filename As String = Path.GetFileName(IniPath)
-    Public objIniFile As New IniFile(Application.StartupPath & "\data.ini")
+    Public objIniFile As New IniFile(IniPath)
 
 
     ''' <summary>
